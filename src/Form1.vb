@@ -32,7 +32,7 @@ Public Class Form1
     Friend Sub DrawLevel() Handles Panel1.Paint
         Dim g As Graphics = Graphics.FromImage(Level)
         g.Clear(Color.Blue)
-        If Not loaded Then Exit Sub
+        If Not loaded OrElse map Is Nothing Then Exit Sub
         ' The upper bound is inclusive, so one extra column and row are drawn to cover tiles that
         ' are only partly scrolled into view.
         For i As Byte = HScrollBar1.Value \ 32 To (HScrollBar1.Value + Panel1.Width) \ 32
@@ -62,7 +62,7 @@ Public Class Form1
         Panel2.CreateGraphics.DrawImage(PL, 0, 0, 32, Panel2.Height)
     End Sub
     Private Sub Form2_MouseClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Panel1.MouseClick
-        If Not loaded Then Exit Sub
+        If Not loaded OrElse map Is Nothing Then Exit Sub
         Select Case e.Button
             Case Windows.Forms.MouseButtons.Left
                 map(CoordsToAddress((e.X + HScrollBar1.Value) \ 32, (e.Y + VScrollBar1.Value) \ 32)) = Tilesel.Value
@@ -72,6 +72,11 @@ Public Class Form1
                 ' the preview.
                 Tilesel.Value = map(CoordsToAddress((e.X + HScrollBar1.Value) \ 32, (e.Y + VScrollBar1.Value) \ 32))
         End Select
+    End Sub
+    Private Sub Panel1_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+        If e.Button = Windows.Forms.MouseButtons.None OrElse e.Location = lastMouse Then Exit Sub
+        lastMouse = e.Location
+        Form2_MouseClick(sender, e)
     End Sub
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
