@@ -30,19 +30,22 @@ Public Class Form1
     Private lastMouse As Point
     Private map As Byte()
     Friend Sub DrawLevel() Handles Panel1.Paint
-        Dim g As Graphics = Graphics.FromImage(Level)
-        g.Clear(Color.Blue)
-        If Not loaded OrElse map Is Nothing Then Exit Sub
-        ' The upper bound is inclusive, so one extra column and row are drawn to cover tiles that
-        ' are only partly scrolled into view.
-        For i As Byte = HScrollBar1.Value \ 32 To (HScrollBar1.Value + Panel1.Width) \ 32
-            For j As Byte = VScrollBar1.Value \ 32 To (VScrollBar1.Value + Panel1.Height) \ 32
-                g.DrawImage(tiles(map(CoordsToAddress(i, j))), (i * 32) - HScrollBar1.Value, (j * 32) - VScrollBar1.Value, 32, 32)
+        Using g As Graphics = Graphics.FromImage(Level)
+            g.Clear(Color.Blue)
+            If Not loaded OrElse map Is Nothing Then Exit Sub
+            ' The upper bound is inclusive, so one extra column and row are drawn to cover tiles that
+            ' are only partly scrolled into view.
+            For i As Byte = HScrollBar1.Value \ 32 To (HScrollBar1.Value + Panel1.Width) \ 32
+                For j As Byte = VScrollBar1.Value \ 32 To (VScrollBar1.Value + Panel1.Height) \ 32
+                    g.DrawImage(tiles(map(CoordsToAddress(i, j))), (i * 32) - HScrollBar1.Value, (j * 32) - VScrollBar1.Value, 32, 32)
+                Next
             Next
-        Next
-        ' The whole view is built in the Level bitmap first and then copied to the panel in one
-        ' call.
-        Panel1.CreateGraphics.DrawImage(Level, 0, 0, 640, 480)
+            ' The whole view is built in the Level bitmap first and then copied to the panel in one
+            ' call.
+            Using pg As Graphics = Panel1.CreateGraphics
+                pg.DrawImage(Level, 0, 0, 640, 480)
+            End Using
+        End Using
     End Sub
     Private Sub Panel2_MouseClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Panel2.MouseClick
         If Not loaded Then Exit Sub
@@ -50,16 +53,18 @@ Public Class Form1
         If e.Button = Windows.Forms.MouseButtons.Left Then Tilesel.Value = ((e.Y + VScrollBar2.Value) \ 32)
     End Sub
     Friend Sub DrawList() Handles Panel2.Paint
-        Dim PL As New Bitmap(32, Panel2.Height)
-        Dim g As Graphics = Graphics.FromImage(PL)
-        g.Clear(Color.Blue)
-        If Not loaded Then Exit Sub
+        Using PL As New Bitmap(32, Panel2.Height), g As Graphics = Graphics.FromImage(PL)
+            g.Clear(Color.Blue)
+            If Not loaded Then Exit Sub
 
-        For j As Byte = VScrollBar2.Value \ 32 To (VScrollBar2.Value + Panel2.Height) \ 32
-            g.DrawImage(tiles(j), 0, (j * 32) - VScrollBar2.Value, 32, 32)
-        Next
+            For j As Byte = VScrollBar2.Value \ 32 To (VScrollBar2.Value + Panel2.Height) \ 32
+                g.DrawImage(tiles(j), 0, (j * 32) - VScrollBar2.Value, 32, 32)
+            Next
 
-        Panel2.CreateGraphics.DrawImage(PL, 0, 0, 32, Panel2.Height)
+            Using pg As Graphics = Panel2.CreateGraphics
+                pg.DrawImage(PL, 0, 0, 32, Panel2.Height)
+            End Using
+        End Using
     End Sub
     Private Sub Form2_MouseClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Panel1.MouseClick
         If Not loaded OrElse map Is Nothing Then Exit Sub
@@ -74,7 +79,7 @@ Public Class Form1
         End Select
     End Sub
     Private Sub Panel1_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
-        If e.Button = Windows.Forms.MouseButtons.None OrElse e.Location = lastMouse Then Exit Sub
+        If e.Button = Windows.Forms.MouseButtons.None OrElse e.Location = lastMouse OrElse Not Panel1.ClientRectangle.Contains(e.Location) Then Exit Sub
         lastMouse = e.Location
         Form2_MouseClick(sender, e)
     End Sub
@@ -85,7 +90,12 @@ Public Class Form1
             .DefaultExt = "map"
             .Filter = "MAP Files|*.map"
             If .ShowDialog = Windows.Forms.DialogResult.OK Then
-                map = My.Computer.FileSystem.ReadAllBytes(.FileName)
+                Try
+                    map = My.Computer.FileSystem.ReadAllBytes(.FileName)
+                Catch ex As Exception
+                    MsgBox("There was an error opening the MAP file!" + vbCrLf + "The error returned was: " + ex.Message, MsgBoxStyle.Critical)
+                    Exit Sub
+                End Try
                 TextBox1.Text = .FileName
                 Button2.Enabled = True
                 LoadPLY(IO.Path.ChangeExtension(.FileName, ".ply"))
@@ -97,7 +107,7 @@ Public Class Form1
     Private Sub LoadPLY(ByVal fileName As String)
         Try
             Dim data As Byte() = My.Computer.FileSystem.ReadAllBytes(fileName)
-            tiles = New Collection(Of Bitmap)
+            Dim newTiles As New Collection(Of Bitmap)
             ' Tiles are added row by row, 10 per row, so tile n comes from column n Mod 10 and row
             ' n \ 10. That gives 120 tiles, which matches Tilesel's maximum of 119.
             For j = 0 To 11
@@ -109,9 +119,10 @@ Public Class Form1
                             p.SetPixel(x, y, Color.FromArgb(data(pixel), data(pixel + 1), data(pixel + 2)))
                         Next
                     Next
-                    tiles.Add(p)
+                    newTiles.Add(p)
                 Next
             Next
+            tiles = newTiles
             loaded = True
             TextBox2.Text = fileName
             Tilesel.Value = 0
@@ -136,7 +147,11 @@ Public Class Form1
             .DefaultExt = "map"
             .Filter = "MAP Files|*.map"
             If .ShowDialog = Windows.Forms.DialogResult.OK Then
-                My.Computer.FileSystem.WriteAllBytes(.FileName, map, False)
+                Try
+                    My.Computer.FileSystem.WriteAllBytes(.FileName, map, False)
+                Catch ex As Exception
+                    MsgBox("There was an error saving the MAP file!" + vbCrLf + "The error returned was: " + ex.Message, MsgBoxStyle.Critical)
+                End Try
             End If
         End With
     End Sub

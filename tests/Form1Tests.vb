@@ -82,6 +82,22 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
+    Public Sub TruncatedPLYKeepsTheTilesBefore()
+        Dim f As Form1 = Open(True)
+        Dim t = Tiles(f)
+        Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), "SRMapEd.Tests.short.ply")
+        IO.File.WriteAllBytes(path, IO.File.ReadAllBytes(PlyPath).Take(50000).ToArray())
+        ' The error MsgBox is modal, so a timer closes it.
+        Dim closer As New Timer With {.Interval = 100}
+        AddHandler closer.Tick, Sub() Application.OpenForms.Cast(Of Form).Where(Function(w) w IsNot f).ToList().ForEach(Sub(w) w.Close())
+        closer.Start()
+        CallHidden(f, "LoadPLY", path)
+        closer.Stop()
+        Assert.Same(t, Tiles(f))
+        f.DrawLevel()
+    End Sub
+
+    <Fact>
     Public Sub LevelIsDrawnFromTheMapAndScrolls()
         Dim f As Form1 = Open(True)
         Assert.Equal(TileAt(1, 2), Drawn(f, 1, 2))
@@ -110,6 +126,7 @@ Public Class Form1Tests
         CallHidden(f.Panel1, "OnMouseMove", Click(MouseButtons.None, 2 * 32 + 5, 5))
         CallHidden(f.Panel1, "OnMouseMove", Click(MouseButtons.Left, 5, 5))
         CallHidden(f.Panel1, "OnMouseMove", Click(MouseButtons.Left, 32 + 5, 5))
+        CallHidden(f.Panel1, "OnMouseMove", Click(MouseButtons.Left, -40, 5))
         Dim map As Byte() = Field("map").GetValue(f)
         Assert.Equal(New Byte() {50, 50, TileAt(2, 0)}, map.Take(3).ToArray())
     End Sub
