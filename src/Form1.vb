@@ -66,7 +66,7 @@ Public Class Form1
             End Using
         End Using
     End Sub
-    Private Sub Form2_MouseClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Panel1.MouseClick
+    Private Sub Panel1_MouseClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Panel1.MouseClick
         If Not loaded OrElse map Is Nothing Then Exit Sub
         Select Case e.Button
             Case Windows.Forms.MouseButtons.Left
@@ -81,7 +81,7 @@ Public Class Form1
     Private Sub Panel1_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
         If e.Button = Windows.Forms.MouseButtons.None OrElse e.Location = lastMouse OrElse Not Panel1.ClientRectangle.Contains(e.Location) Then Exit Sub
         lastMouse = e.Location
-        Form2_MouseClick(sender, e)
+        Panel1_MouseClick(sender, e)
     End Sub
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
