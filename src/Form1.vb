@@ -18,7 +18,7 @@ Public Class Form1
     ''' example, pixel (33, 1) starts at 99 + 960 = 1059.
     ''' </summary>
     Function CoordsToAddressPLY(ByVal x As Integer, ByVal y As Integer) As UInt32
-        Return (x * (96 \ 32)) + (y * (960 * 1))
+        Return (x * 3) + (y * 960)
     End Function
 
     Private Sub ScrollBar_Scroll(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ScrollEventArgs) Handles HScrollBar1.Scroll, VScrollBar1.Scroll
